@@ -134,11 +134,11 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
         Get
             ' Nothing is cached. Every read opens the resources again and, for a bitmap, creates a
             ' new icon handle.
-            Dim t0 As Double = Timer
+            Dim t0 As Double = DateAndTime.Timer
             Icon = GetResourceIcon()
             ' The total is Shared, so it sums over all containers. The debug line shows that
             ' running total, not the time of this call.
-            m_GetIconTime += (Timer - t0)
+            m_GetIconTime += (DateAndTime.Timer - t0)
             System.Diagnostics.Debug.Print("PlugInIcon - LoadTime: " & m_GetIconTime.ToString)
         End Get
     End Property
@@ -239,7 +239,7 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
 
     Function CreatePlugIn() As IPlugIn
 
-        Dim t0 As Double = Timer
+        Dim t0 As Double = DateAndTime.Timer
         ' CreateInstance needs a public parameterless constructor. DirectCast throws
         ' InvalidCastException when the type does not implement IPlugIn, and that happens before
         ' the container is registered below.
@@ -254,7 +254,7 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
 
         obj.PlugInManager = m_PlugInManager
 
-        LogHandler.LogDebug(GetType(PlugInContainer), "PlugIn CreateTime (" & m_FullTypeName & "): " & Timer - t0)
+        LogHandler.LogDebug(GetType(PlugInContainer), "PlugIn CreateTime (" & m_FullTypeName & "): " & DateAndTime.Timer - t0)
         Return obj
 
     End Function

@@ -361,7 +361,7 @@ Public Class PlugInManager
     ''' being notified. The timing output goes only to the debug listener.
     ''' </summary>
     Public Sub SelectedGraphElementsChanged(ByVal Elements As TORTERIO.TORTERIOCollections.TORTERIOHashArrayList)
-        For Each Plugin In LoadedPluginsUnique
+        For Each Plugin As PlugInContainer In LoadedPluginsUnique
             Try
                 If Plugin.PlugIn IsNot Nothing Then
                     Dim start As Double = DateAndTime.Timer
@@ -378,7 +378,7 @@ Public Class PlugInManager
     ''' remaining modules.
     ''' </summary>
     Public Sub GraphDocChanged(ByVal GraphDoc As TORTERIO.TORTERIO2DEngine.TORTERIODocuments.ISHGDocument)
-        For Each Plugin In LoadedPluginsUnique
+        For Each Plugin As PlugInContainer In LoadedPluginsUnique
             If Plugin.PlugIn IsNot Nothing Then
                 Plugin.PlugIn.GraphDocChanged(GraphDoc)
             End If
@@ -409,7 +409,7 @@ Public Class PlugInManager
     End Sub
 
     Public Sub InitializePlugIns(ByVal GraphDoc As TORTERIO.TORTERIO2DEngine.TORTERIODocuments.ISHGDocument, ByVal CurrXMLDoc As TORTERIO.XMLStructure.XMLDocument.XMLDoc)
-        For Each Plugin In LoadedPluginsUnique
+        For Each Plugin As PlugInContainer In LoadedPluginsUnique
             If Plugin.PlugIn IsNot Nothing Then
                 Plugin.PlugIn.InitializePlugIn(GraphDoc, CurrXMLDoc)
             End If
@@ -704,7 +704,7 @@ Public Class PlugInManager
     ''' </summary>
     Public Sub CollectedDataChanged(ByVal sender As Object)
         Try
-            For Each Plugin In LoadedPluginsUnique
+            For Each Plugin As PlugInContainer In LoadedPluginsUnique
                 Plugin.PlugIn.CollectedDataChanged(sender)
             Next
         Catch ex As Exception
