@@ -1,0 +1,26 @@
+<Collection("PlugIn-Ordner")>
+Public Class LoadPlugInsTests
+    Private ReadOnly m_Folder As PlugInFolderFixture
+
+    Public Sub New(folder As PlugInFolderFixture)
+        m_Folder = folder
+    End Sub
+
+    <Fact>
+    Public Sub LoadPlugInsCreatesServicesInOrderRegistersModulesAndAsksTheSecurityProvider()
+        Dim manager As PlugInManager = m_Folder.Manager
+        Assert.True(m_Folder.Loaded)
+        ' Dienst B stands first in its assembly; ServicePlugInOrder puts Dienst A first.
+        Assert.True(CInt(manager.QueryInformation("Erstellt", "Dienst A", "")) < CInt(manager.QueryInformation("Erstellt", "Dienst B", "")))
+        Assert.Same(manager.PlugIn("TestPlugIns.ServiceA"), manager.LoadedPlugIns("TestPlugIns.ServiceA"))
+
+        Dim modul As PlugInContainer = manager.PlugIn("TestPlugIns.TestModule")
+        Assert.Equal("Testmodul", modul.PlugInName)
+        Assert.Null(modul.PlugIn)
+        Assert.False(manager.LoadedPlugIns.ContainsKey("Testmodul"))
+
+        Assert.NotNull(manager.PlugIn("AllowedPlugIn.AllowedModule"))
+        Assert.Null(manager.PlugIn("RefusedPlugIn.RefusedModule"))
+        Assert.Contains("Kaputt.dll", m_Folder.Log)
+    End Sub
+End Class
