@@ -1071,14 +1071,14 @@ Public Class PlugInManager
     <CLSCompliant(True)>
     Public Function LoadInDockContent(PlugInCont As PlugInContainer, Optional ByVal Show As Boolean = True, Optional ByVal Reset As Boolean = True) As FDockContentTemplate
         If Me.m_DockPane IsNot Nothing Then
-            PlugInCont.ClearPlugIn()
+            If Reset Then PlugInCont.ClearPlugIn()
             Dim Plugin As AbstractPlugInUC = Nothing
             ' A lazy module gets an empty placeholder control flagged LazyLoad instead of a real
             ' instance.
             If PlugInCont.LazyLoad Then
                 Plugin = New AbstractPlugInUC
                 Plugin.LazyLoad = True
-            ElseIf PlugInCont.PlugIn Is Nothing AndAlso Not Reset And PlugInCont.PlugIn Is Nothing Then
+            ElseIf PlugInCont.PlugIn Is Nothing Then
                 PlugInCont.CreatePlugIn()
                 Plugin = PlugInCont.PlugIn
                 ' A module whose Tag reads "dispose" after creation is dropped and not shown.
