@@ -14,5 +14,28 @@ Public Class PlainDockTheme
         For Each factory As PropertyInfo In GetType(DockPanelExtender).GetProperties()
             If factory.CanWrite Then factory.SetValue(Extender, factory.GetValue(defaultTheme.Extender, Nothing), Nothing)
         Next
+        Extender.AutoHideStripFactory = New HiddenAutoHideStripFactory(Extender.AutoHideStripFactory)
     End Sub
+
+    ''' <summary>
+    ''' The default auto-hide strip shows no tabs, but it covers the whole panel and leaves the
+    ''' windows docked to a side visible only through its window region, which Mono ignores. So it
+    ''' stays hidden.
+    ''' </summary>
+    Private Class HiddenAutoHideStripFactory
+        Implements DockPanelExtender.IAutoHideStripFactory
+
+        Private ReadOnly m_Factory As DockPanelExtender.IAutoHideStripFactory
+
+        Public Sub New(factory As DockPanelExtender.IAutoHideStripFactory)
+            m_Factory = factory
+        End Sub
+
+        Public Function CreateAutoHideStrip(panel As DockPanel) As AutoHideStripBase Implements DockPanelExtender.IAutoHideStripFactory.CreateAutoHideStrip
+            Dim strip As AutoHideStripBase = m_Factory.CreateAutoHideStrip(panel)
+            strip.Visible = False
+            AddHandler strip.VisibleChanged, Sub() strip.Visible = False
+            Return strip
+        End Function
+    End Class
 End Class
