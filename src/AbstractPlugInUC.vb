@@ -104,11 +104,7 @@ Public Class AbstractPlugInUC
     Public Overridable Sub CollectedDataChanged(sender As Object) Implements IPlugIn.CollectedDataChanged
     End Sub
 
-    ''' <summary>
-    ''' Not Overridable, so calls through IPlugIn reach this empty body unless a derived class
-    ''' implements IPlugIn again.
-    ''' </summary>
-    Public Sub UpgradeTypeDescriptorBeforSelect(SelectedObject As TORTERIOTypeDescriptor) _
+    Public Overridable Sub UpgradeTypeDescriptorBeforSelect(SelectedObject As TORTERIOTypeDescriptor) _
            Implements IPlugIn.UpgradeTypeDescriptorBeforSelect
         Return
     End Sub
@@ -131,10 +127,7 @@ Public Class AbstractPlugInUC
         End Set
     End Property
 
-    ''' <summary>
-    ''' Not Overridable either, so the same rule applies here.
-    ''' </summary>
-    Public Sub UpgradeElementProperties(BaseElement As ISHGBase, Values As TORTERIOTypeDescriptor) _
+    Public Overridable Sub UpgradeElementProperties(BaseElement As ISHGBase, Values As TORTERIOTypeDescriptor) _
            Implements IPlugIn.UpgradeElementProperties
     End Sub
 End Class

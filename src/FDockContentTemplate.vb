@@ -66,9 +66,8 @@ Public Class FDockContentTemplate
                 End If
             Else
                 If PlugIn IsNot Nothing Then
-                    ' Without the prompt, the shutdown result is ignored and the window closes
-                    ' anyway.
-                    PlugIn.PlugIn.ShutDownPlugIn()
+                    ' Without the prompt, a False result from the shutdown cancels the close too.
+                    If PlugIn.PlugIn.ShutDownPlugIn() = False Then e.Cancel = True
                 End If
             End If
         End If
@@ -84,12 +83,12 @@ Public Class FDockContentTemplate
         ' Only DpiX is compared, so at 96 DPI nothing changes.
         If G.DpiX = 96 Then Exit Sub
         If sp.Orientation = Orientation.Vertical Then
-            my = G.DpiX / 72
+            my = G.DpiX / 96
         Else
-            my = G.DpiY / 72
+            my = G.DpiY / 96
         End If
         If sp.FixedPanel = FixedPanel.Panel1 Then
-            ' Example at 144 DPI: factor 144 / 72 = 2.0, so a distance of 100 becomes 200. With
+            ' Example at 144 DPI: factor 144 / 96 = 1.5, so a distance of 100 becomes 150. With
             ' FixedPanel.None nothing changes.
             sp.SplitterDistance = CInt(sp.SplitterDistance * my)
         ElseIf sp.FixedPanel = FixedPanel.Panel2 Then
@@ -100,8 +99,8 @@ Public Class FDockContentTemplate
                 ddist = sp.Panel2.ClientSize.Height
             End If
             ddist2 = CInt(ddist * my)
-            ' Panel2 keeps its scaled size: a width of 100 grows to 200 at factor 2.0, so the
-            ' splitter moves 100 toward Panel1.
+            ' Panel2 keeps its scaled size: a width of 100 grows to 150 at factor 1.5, so the
+            ' splitter moves 50 toward Panel1.
             sp.SplitterDistance -= (ddist2 - ddist)
         End If
     End Sub

@@ -17,7 +17,7 @@ Public Class FPlugInUCContainer
             Return pPlugIn
         End Get
         Set(ByVal Value As PlugInContainer)
-            ' Only stored here; this form does not use the reference itself.
+            ' The Info menu shows its name and description.
             pPlugIn = Value
         End Set
     End Property
@@ -30,6 +30,6 @@ Public Class FPlugInUCContainer
     End Sub
 
     Private Sub mnuAbout_Click(sender As Object, e As EventArgs) Handles mnuAbout.Click
-
+        MsgBox(pPlugIn.PlugInName + vbCrLf + pPlugIn.PlugInDescription, MsgBoxStyle.Information, "Info")
     End Sub
 End Class

@@ -440,6 +440,7 @@ Public Class PlugInInfoAttribute
             Return Me.m_ServicePlugIn
         End Get
         Set(ByVal Value As Boolean)
+            m_ServicePlugIn = Value
         End Set
     End Property
 

@@ -428,7 +428,7 @@ Public Class PlugInManager
     Public Sub OpenDrawingWaitForNew(ByVal Path As String)
         Dim currentXml As String = ""
         If XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc IsNot Nothing Then currentXml = XMLStructure.XMLDocument.XMLDoc.CurrentXMLDoc.XMLPath
-        Dim currentDir As String = IO.Path.GetDirectoryName(currentXml)
+        Dim currentDir As String = If(currentXml = String.Empty, String.Empty, IO.Path.GetDirectoryName(currentXml))
         Dim newDir As String = IO.Path.GetDirectoryName(Path)
         Dim newFile As String = IO.Path.GetFileNameWithoutExtension(Path)
         'select the file name without extensions
@@ -669,13 +669,13 @@ Public Class PlugInManager
     End Sub
 
     ''' <summary>
-    ''' The global address is compared ignoring case and delivered to every entry of
-    ''' m_LoadedPlugIns. A module registered under several keys receives it once per key. Any other
-    ''' receiver must be a key of m_LoadedPlugIns; unknown receivers are silently ignored.
+    ''' The global address is compared ignoring case and delivered to every loaded module once,
+    ''' even if it is registered under several keys. Any other receiver must be a key of
+    ''' m_LoadedPlugIns; unknown receivers are silently ignored.
     ''' </summary>
     Public Sub PublishInformation(ByVal Receiver As String, ByVal Sender As String, ByVal Key As String, ByVal Data As Object)
         If Receiver.ToLower = "Plugin_Global_Publish_Address".ToLower Then 'the address, which is layed over every plugin
-            For Each Plugin As PlugInContainer In m_LoadedPlugIns.Values
+            For Each Plugin As PlugInContainer In LoadedPluginsUnique
                 Plugin.PlugIn.PublishInformation(Receiver, Sender, Key, Data)
             Next
         Else
@@ -1184,6 +1184,12 @@ Public Class PlugInManager
 #Region "Settings Area"
     Private m_SettingsTable As New DataTable
 
+    Public ReadOnly Property SettingsTable() As DataTable
+        Get
+            Return m_SettingsTable
+        End Get
+    End Property
+
     Private Sub InitSettingsTable()
         Me.m_SettingsTable.Columns.Add("Name", GetType(String))
         Me.m_SettingsTable.Columns.Add("DisplayName", GetType(String))
@@ -1434,7 +1440,8 @@ Public Class PlugInManager
     ''' <param name="parameter">The chapterfile to be opened (Must not contain drivename as this is used from DB)</param>
     Public Shared Sub ShowHelp(ByVal parent As Control, ByVal HelpFile As String, ByVal command As HelpNavigator, ByVal parameter As Object)
         ' Only the existence of the help file is checked. The parameter is passed unchanged as the
-        ' command line for HH.exe from the Windows directory.
+        ' command line for HH.exe from the Windows directory, started in the help file's folder.
+        If HelpFile.StartsWith("\") Then HelpFile = HelpFile.Substring(1)
         Dim chmFile As String = IO.Path.Combine(HelpPath, HelpFile)
         If Not IO.File.Exists(chmFile) Then
             MsgBox("Hilfedatei konnte nicht gefunden werden!" + vbCrLf + "(" + chmFile + ")", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly, "Hilfesystem...")
@@ -1445,7 +1452,7 @@ Public Class PlugInManager
                 Dim processStartInfo As New ProcessStartInfo
                 processStartInfo.FileName = hhexe
                 processStartInfo.Arguments = parameter
-                processStartInfo.WorkingDirectory = Path.GetDirectoryName(OnlineHelpURL)
+                processStartInfo.WorkingDirectory = Path.GetDirectoryName(chmFile)
                 processStartInfo.UseShellExecute = False
                 Process.Start(processStartInfo)
             Catch ex As Exception

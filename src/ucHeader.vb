@@ -109,7 +109,7 @@ Public Class ucHeader
 
     Public ReadOnly Property ButtonPanelLeft() As Control
         Get
-            Return FlowLayoutPanel1
+            Return panLeft
         End Get
     End Property
 

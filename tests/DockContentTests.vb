@@ -1,3 +1,15 @@
+<PlugInInfo("Schliessbar", True, "Fragt beim Schliessen")>
+Public Class ClosingPlugIn
+    Inherits AbstractPlugInUC
+    Public ShutDownAnswer As Boolean = True
+    Public ShutDownCalls As Integer
+
+    Public Overrides Function ShutDownPlugIn() As Boolean
+        ShutDownCalls += 1
+        Return ShutDownAnswer
+    End Function
+End Class
+
 Public Class DockContentTests
 
     <Fact>
@@ -14,5 +26,23 @@ Public Class DockContentTests
 
         Assert.Same(first, manager.LoadInDockContent(container, Reset:=False).Controls(0))
         Assert.NotSame(first, manager.LoadInDockContent(container).Controls(0))
+    End Sub
+
+    <Fact>
+    Public Sub WithoutThePromptAFalseShutDownKeepsTheWindowOpen()
+        PropertyService.Set("RKVView.Core.CloseModuleNachfrage", False)
+        Try
+            Dim manager As PlugInManager = NewManager()
+            Dim container As PlugInContainer = NewContainer(Of ClosingPlugIn)(manager)
+            Dim window As FDockContentTemplate = manager.LoadInDockContent(container)
+            Dim plugIn As ClosingPlugIn = DirectCast(container.PlugIn, ClosingPlugIn)
+            plugIn.ShutDownAnswer = False
+
+            Assert.Null(AnswerMessageBox(DialogResult.Yes, AddressOf window.Close))
+            Assert.Equal(1, plugIn.ShutDownCalls)
+            Assert.Same(window, manager.LoadedPlugInContainers("Schliessbar"))
+        Finally
+            PropertyService.Set("RKVView.Core.CloseModuleNachfrage", True)
+        End Try
     End Sub
 End Class

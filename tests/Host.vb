@@ -12,6 +12,7 @@ Public Module Host
         Dim form As New Form
         Dim dock As New DockPanel With {.Dock = DockStyle.Fill, .Theme = New PlainDockTheme}
         form.Controls.Add(dock)
+        form.Show()
         Return New PlugInManager(If(folder, NewFolder()), form, dock, New Dictionary(Of String, String))
     End Function
 
@@ -42,6 +43,31 @@ Public Module Host
     Public Function NewContainer(Of T As IPlugIn)(manager As PlugInManager, Optional lazyLoad As Boolean = False) As PlugInContainer
         Dim info As PlugInInfoAttribute = DirectCast(Attribute.GetCustomAttribute(GetType(T), GetType(PlugInInfoAttribute)), PlugInInfoAttribute)
         Return New PlugInContainer(GetType(T).Assembly, GetType(T).FullName, info.PlugInName, info.PlugInDesc, info.Dockable, info.ServicePlugIn, lazyLoad, manager)
+    End Function
+
+    ''' <summary>
+    ''' Runs the action and answers the message box it shows with the given button, as a user
+    ''' would. Returns the box's caption and text, or Nothing when the action showed none.
+    ''' </summary>
+    Public Function AnswerMessageBox(answer As DialogResult, action As Action) As String
+        Dim shown As String = Nothing
+        Dim clicker As New Timer With {.Interval = 50}
+        AddHandler clicker.Tick, Sub()
+                                     For Each box As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                         If box.GetType.Name = "MessageBoxForm" AndAlso box.DialogResult = DialogResult.None Then
+                                             Dim text As Reflection.FieldInfo = box.GetType.GetField("msgbox_text", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+                                             shown = box.Text & ": " & CStr(text.GetValue(box))
+                                             box.DialogResult = answer
+                                         End If
+                                     Next
+                                 End Sub
+        clicker.Start()
+        Try
+            action()
+        Finally
+            clicker.Dispose()
+        End Try
+        Return shown
     End Function
 End Module
 

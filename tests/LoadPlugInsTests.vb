@@ -23,4 +23,9 @@ Public Class LoadPlugInsTests
         Assert.Null(manager.PlugIn("RefusedPlugIn.RefusedModule"))
         Assert.Contains("Kaputt.dll", m_Folder.Log)
     End Sub
+
+    <Fact>
+    Public Sub ServicePlugInGivenAsNamedArgumentMakesAService()
+        Assert.NotNull(m_Folder.Manager.LoadedPlugIns("Dienst C").PlugIn)
+    End Sub
 End Class
