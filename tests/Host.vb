@@ -111,9 +111,11 @@ End Class
 
 ''' <summary>
 ''' One plug-in folder for the whole run, loaded once: LoadPlugIns skips assemblies already loaded.
-''' It holds the plug-ins of tests/PlugIns and a file that is no assembly.
+''' It holds the plug-ins of tests/PlugIns and files that are no assembly: one under a name that
+''' LoadPlugIns deletes, one under an excluded name, one under the name of a loaded assembly.
 ''' </summary>
 Public Class PlugInFolderFixture
+    Public Shared ReadOnly NoAssemblies As String() = {"Kaputt.dll", "PlugInLib.dll", "EPPlus.dll", "TORTERIOStubs.dll"}
     Public ReadOnly Manager As PlugInManager
     Public ReadOnly Loaded As Boolean
     Public ReadOnly Log As String
@@ -123,7 +125,9 @@ Public Class PlugInFolderFixture
         For Each dll As String In Directory.GetFiles(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PlugIns"), "*.dll")
             File.Copy(dll, Path.Combine(folder, Path.GetFileName(dll)))
         Next
-        File.WriteAllText(Path.Combine(folder, "Kaputt.dll"), "keine Assembly")
+        For Each name As String In NoAssemblies
+            File.WriteAllText(Path.Combine(folder, name), "keine Assembly")
+        Next
         Manager = NewManager(folder)
         Manager.SecurityProvider = New TestSecurityProvider("Freigegeben")
         Dim result As Boolean
