@@ -44,4 +44,11 @@ Public Class MessagingTests
         Assert.Single(Calls("Dienst B"), Function(c) c = "PublishInformation Rundruf")
         Assert.Single(Calls("Dienst B"), Function(c) c = "PublishInformation Direkt")
     End Sub
+
+    <Fact>
+    Public Sub AnUnknownReceiverGetsNothingAndAnUnknownQueryAnswersNothing()
+        m_Manager.PublishInformation("Unbekannt", "Test", "Verloren", Nothing)
+        Assert.DoesNotContain("PublishInformation Verloren", Calls("Dienst A"))
+        Assert.Null(m_Manager.QueryInformation("Aufrufe", "Unbekannt", "Test"))
+    End Sub
 End Class
