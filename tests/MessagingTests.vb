@@ -1,3 +1,14 @@
+<PlugInInfo("Fehlerhaft", False, "Scheitert am neuen Dokument")>
+Public Class FailingPlugIn
+    Inherits AbstractPlugInUC
+    Public Shared Documents As Integer
+
+    Public Overrides Sub XMLDocChanged(CurrXMLDoc As XMLDoc)
+        Documents += 1
+        Throw New InvalidOperationException("Dokument abgelehnt")
+    End Sub
+End Class
+
 ''' <summary>
 ''' Broadcasts and messages reach the services of the loaded plug-in folder. A service stands under
 ''' two keys in LoadedPlugIns, its name and its type's full name.
@@ -50,5 +61,17 @@ Public Class MessagingTests
         m_Manager.PublishInformation("Unbekannt", "Test", "Verloren", Nothing)
         Assert.DoesNotContain("PublishInformation Verloren", Calls("Dienst A"))
         Assert.Null(m_Manager.QueryInformation("Aufrufe", "Unbekannt", "Test"))
+    End Sub
+
+    <Fact>
+    Public Sub AFailingPlugInIsReportedAndTheOthersStillGetTheNewDocument()
+        Dim manager As PlugInManager = NewManager()
+        NewContainer(Of FailingPlugIn)(manager).CreatePlugIn()
+        Dim second As New PlugInContainer(GetType(FailingPlugIn).Assembly, GetType(FailingPlugIn).FullName, "Auch fehlerhaft", "", False, False, False, manager)
+        second.CreatePlugIn()
+        FailingPlugIn.Documents = 0
+        Dim report As String = AnswerMessageBox(DialogResult.OK, Sub() manager.XMLDocChanged(New XMLDoc))
+        Assert.Contains("Dokument abgelehnt", report)
+        Assert.Equal(2, FailingPlugIn.Documents)
     End Sub
 End Class
