@@ -61,7 +61,6 @@ Public Class HeaderTests
         AddHandler header.HelpClicked, Sub(sender, e) raised.Add("Help")
         AddHandler header.ZoomLevelChanged, Sub(zoom) raised.Add(zoom)
 
-        header.Title = "Klein"
         Child(Of Button)(header, "cmdHelp").PerformClick()
         Child(Of ComboBox)(header, "cmbZoom").SelectedItem = "200%"
         Assert.Equal({"Help", "200%"}, raised)
