@@ -253,6 +253,8 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
         m_PlugInInst = obj
 
         obj.PlugInManager = m_PlugInManager
+        If TypeOf obj Is IPluginExtended Then DirectCast(obj, IPluginExtended).PlugInContainer = Me
+        AddHandler obj.PlugInClosed, AddressOf m_PlugInManager.PlugInClosed
 
         LogHandler.LogDebug(GetType(PlugInContainer), "PlugIn CreateTime (" & m_FullTypeName & "): " & DateAndTime.Timer - t0)
         Return obj

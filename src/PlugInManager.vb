@@ -1136,6 +1136,16 @@ Public Class PlugInManager
     End Sub
 
     ''' <summary>
+    ''' Handles PlugInClosed of every instance that CreatePlugIn builds: the container holding the
+    ''' closed instance drops its reference to it.
+    ''' </summary>
+    Friend Sub PlugInClosed(ByVal sender As IPlugIn)
+        For Each Plugin As PlugInContainer In LoadedPluginsUnique
+            If Plugin.PlugIn Is sender Then Plugin.ClearPlugIn()
+        Next
+    End Sub
+
+    ''' <summary>
     ''' Both container kinds are removed from the registries by PlugInName and disposed. Only the
     ''' form container also clears its plug-in instance.
     ''' </summary>
