@@ -1052,6 +1052,7 @@ Public Class PlugInManager
             Plugin.ContainerForm = Container
             Plugin.ContainerFormMenu = Container.mnuMain
             Plugin.PlugInManager = Me
+            Plugin.InitializeContainerForm()
             Container.Text = PlugInCont.PlugInName
             Container.PlugIn = PlugInCont
             Container.panPlugInContainer.Controls.Add(Plugin)
@@ -1133,6 +1134,7 @@ Public Class PlugInManager
         Plugin.ContainerForm = Container
         Plugin.ContainerFormMenu = New MenuStrip
         Plugin.PlugInManager = Me
+        Plugin.InitializeContainerForm()
     End Sub
 
     ''' <summary>

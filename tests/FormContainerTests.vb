@@ -1,3 +1,13 @@
+<PlugInInfo("Menü", True, "Füllt das Menü seines Fensters")>
+Public Class MenuPlugIn
+    Inherits AbstractPlugInUC
+    Public SeenWindows As New List(Of Form)
+
+    Public Overrides Sub InitializeContainerForm()
+        If ContainerFormMenu IsNot Nothing AndAlso Not ContainerForm.Visible Then SeenWindows.Add(ContainerForm)
+    End Sub
+End Class
+
 Public Class FormContainerTests
 
     <Fact>
@@ -32,5 +42,15 @@ Public Class FormContainerTests
         Assert.Contains("Anzeige", info)
         Assert.Contains("Zeigt etwas an", info)
         form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InitializeContainerFormComesBeforeEitherWindowShows()
+        Dim manager As PlugInManager = NewManager()
+        Dim container As PlugInContainer = NewContainer(Of MenuPlugIn)(manager)
+        manager.LoadInFormContainer(container)
+        Dim form As Form = manager.LoadedPlugInContainers("Menü")
+        Dim window As FDockContentTemplate = manager.LoadInDockContent(container, Reset:=False)
+        Assert.Equal({form, window}, DirectCast(container.PlugIn, MenuPlugIn).SeenWindows)
     End Sub
 End Class
