@@ -56,16 +56,16 @@ Public Class FDockContentTemplate
         If e.CloseReason = CloseReason.UserClosing Then
             If PropertyService.Get("RKVView.Core.CloseModuleNachfrage", True) Then
                 If MsgBox("Wollen Sie die Erweiterung " + Me.TabText + " wirklich schließen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
-                    If PlugIn IsNot Nothing Then
+                    If PlugIn IsNot Nothing AndAlso PlugIn.PlugIn IsNot Nothing Then
                         ' A False result from the shutdown cancels the close. Without a plug-in
-                        ' the window simply closes.
+                        ' instance, as behind a LazyLoad placeholder, the window simply closes.
                         If PlugIn.PlugIn.ShutDownPlugIn() = False Then e.Cancel = True
                     End If
                 Else
                     e.Cancel = True
                 End If
             Else
-                If PlugIn IsNot Nothing Then
+                If PlugIn IsNot Nothing AndAlso PlugIn.PlugIn IsNot Nothing Then
                     ' Without the prompt, a False result from the shutdown cancels the close too.
                     If PlugIn.PlugIn.ShutDownPlugIn() = False Then e.Cancel = True
                 End If

@@ -102,6 +102,20 @@ Public Class DockContentTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ALazyPlaceholderClosesLikeAnyWindow()
+        PropertyService.Set("RKVView.Core.CloseModuleNachfrage", False)
+        Try
+            Dim manager As PlugInManager = NewManager()
+            Dim window As FDockContentTemplate = manager.LoadInDockContent(NewContainer(Of DisplayPlugIn)(manager, lazyLoad:=True))
+            window.Close()
+            Assert.True(window.IsDisposed)
+            Assert.False(manager.LoadedPlugInContainers.ContainsKey("Anzeige"))
+        Finally
+            PropertyService.Set("RKVView.Core.CloseModuleNachfrage", True)
+        End Try
+    End Sub
+
     Private Sub SupplyWindow(PersistString As String, ByRef DockContent As IDockContent)
         If PersistString = "Gespeichert" Then DockContent = New DockContent With {.Text = PersistString}
     End Sub
