@@ -254,7 +254,7 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
 
         obj.PlugInManager = m_PlugInManager
         If TypeOf obj Is IPluginExtended Then DirectCast(obj, IPluginExtended).PlugInContainer = Me
-        AddHandler obj.PlugInClosed, AddressOf m_PlugInManager.PlugInClosed
+        AddHandler obj.PlugInClosed, Sub(sender As IPlugIn) m_PlugInManager.PlugInClosed(Me, sender)
 
         LogHandler.LogDebug(GetType(PlugInContainer), "PlugIn CreateTime (" & m_FullTypeName & "): " & DateAndTime.Timer - t0)
         Return obj

@@ -1138,13 +1138,11 @@ Public Class PlugInManager
     End Sub
 
     ''' <summary>
-    ''' Handles PlugInClosed of every instance that CreatePlugIn builds: the container holding the
-    ''' closed instance drops its reference to it.
+    ''' Handles PlugInClosed of the instance that CreatePlugIn built in PlugInCont: the container
+    ''' drops its reference to it, registered or not, unless it already holds a newer instance.
     ''' </summary>
-    Friend Sub PlugInClosed(ByVal sender As IPlugIn)
-        For Each Plugin As PlugInContainer In LoadedPluginsUnique
-            If Plugin.PlugIn Is sender Then Plugin.ClearPlugIn()
-        Next
+    Friend Sub PlugInClosed(ByVal PlugInCont As PlugInContainer, ByVal sender As IPlugIn)
+        If PlugInCont.PlugIn Is sender Then PlugInCont.ClearPlugIn()
     End Sub
 
     ''' <summary>
