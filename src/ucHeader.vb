@@ -159,9 +159,9 @@ Public Class ucHeader
                     LoadImageInBox(picLeft, f)
                 ElseIf f2.ToLower() Like "logoright.???" Then
                     LoadImageInBox(picRight, f)
-                    Dim i = Image.FromFile(f)
-                    ' Right-aligns the logo inside its 300-pixel panel: a 200-pixel image is
-                    ' placed at x 100.
+                    Dim i = picRight.BackgroundImage
+                    ' Right-aligns the logo shown, the designer's if the file could not be loaded,
+                    ' inside its 300-pixel panel: a 200-pixel image is placed at x 100.
                     picRight.Location = New Point(panLogoRight.Width - i.Width, 0)
                     picRight.Width = i.Width
                 End If
@@ -188,6 +188,7 @@ Public Class ucHeader
         Try
             Dim gr As Graphics = Me.CreateGraphics
             Dim size As SizeF = gr.MeasureString(lblTitle.Text, lblTitle.Font)
+            gr.Dispose()
             Dim aktprozent As Double = 0
             If lblTitle.Text <> String.Empty AndAlso lblTitle.Width > 0 Then
                 ' Scales the font by how much the text overflows the label: width 448 and text 560
@@ -230,10 +231,12 @@ Public Class ucHeader
         End Select
         Dim neueSchrift As New Font(Me.Font.FontFamily, fs)
 
-        ' Needs a control named "dgAnlagenList" somewhere below the grandparent. The font is set
-        ' on that list's parent and grandparent, so it reaches the list through inheritance.
+        ' Without a control named "dgAnlagenList" somewhere below the grandparent no font changes.
+        ' The font is set on that list's parent and grandparent, so it reaches the list through
+        ' inheritance.
         If Parent IsNot Nothing AndAlso
-           Parent.Parent IsNot Nothing Then
+           Parent.Parent IsNot Nothing AndAlso
+           Parent.Parent.Controls.Find("dgAnlagenList", True).Any() Then
             Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault().Parent.Parent.Font = neueSchrift
             Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault().Parent.Font = neueSchrift
         End If

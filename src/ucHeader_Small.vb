@@ -144,6 +144,7 @@ Public Class ucHeader_Small
         Try
             Dim gr As Drawing.Graphics = Me.CreateGraphics
             Dim sz As SizeF = gr.MeasureString(lblTitle.Text, lblTitle.Font)
+            gr.Dispose()
             Dim p As Double = 0
 
             ' Empty text or a zero width resets the title to full size instead of the 6 floor.
@@ -192,11 +193,12 @@ Public Class ucHeader_Small
 
         Dim f As New Font(Me.Font.FontFamily, size)
 
-        If Not Me.Parent Is Nothing AndAlso Not Me.Parent.Parent Is Nothing Then
+        If Not Me.Parent Is Nothing AndAlso Not Me.Parent.Parent Is Nothing AndAlso
+           Me.Parent.Parent.Controls.Find("dgAnlagenList", True).Any() Then
             ' The first control named "dgAnlagenList" anywhere below this header's grandparent is
             ' located, and the font is set on that control's parent and grandparent. The zoom
             ' therefore reaches the list through the containers that hold it. Nothing is resized
-            ' while the header has no grandparent.
+            ' while the header has no grandparent or no such list.
             Me.Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault.Parent.Parent.Font = f
             Me.Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault.Parent.Font = f
         End If

@@ -4,10 +4,10 @@ Public Class HeaderTests
 
     ''' <summary>
     ''' A form that holds the header two levels below it, beside a list named dgAnlagenList in two
-    ''' containers of its own, as a module lays them out.
+    ''' containers of its own, as a module lays them out; without withList the list has another name.
     ''' </summary>
-    Private Shared Function ShowInModule(header As Control) As DataGridView
-        Dim list As New DataGridView With {.Name = "dgAnlagenList"}
+    Private Shared Function ShowInModule(header As Control, Optional withList As Boolean = True) As DataGridView
+        Dim list As New DataGridView With {.Name = If(withList, "dgAnlagenList", "andereListe")}
         Dim listPanel As New Panel
         listPanel.Controls.Add(list)
         Dim listGroup As New Panel
@@ -43,6 +43,9 @@ Public Class HeaderTests
         Assert.Equal({"Report", "Reserve", "125%"}, raised)
         Assert.Equal(10.31F, list.Parent.Font.Size)
         Assert.Equal(10.31F, list.Parent.Parent.Font.Size)
+        Dim withoutList As New ucHeader
+        ShowInModule(withoutList, withList:=False)
+        Child(Of ComboBox)(withoutList, "cmbZoom").SelectedItem = "150%"
 
         Dim title As Label = Child(Of Label)(header, "lblTitle")
         header.Title = New String("W"c, 80)
@@ -65,6 +68,9 @@ Public Class HeaderTests
         Child(Of ComboBox)(header, "cmbZoom").SelectedItem = "200%"
         Assert.Equal({"Help", "200%"}, raised)
         Assert.Equal(16.5F, list.Parent.Parent.Font.Size)
+        Dim withoutList As New ucHeader_Small
+        ShowInModule(withoutList, withList:=False)
+        Child(Of ComboBox)(withoutList, "cmbZoom").SelectedItem = "150%"
     End Sub
 
     <Fact>
@@ -91,6 +97,10 @@ Public Class HeaderTests
             ' Right-aligned in its panel.
             Assert.Equal(Child(Of Panel)(header, "panLogoRight").Width, picRight.Right)
             Assert.Equal(120, picRight.Width)
+
+            File.WriteAllText(Path.Combine(appData, "HeaderImages", "logoright.png"), "kein Bild")
+            Dim shown As String = AnswerMessageBox(DialogResult.OK, Sub() header = New ucHeader)
+            Assert.Contains("Bild konnte nicht geladen werden!", shown)
         Finally
             PropertyService.Set("RKVView.Core.AppData", String.Empty)
         End Try
