@@ -29,6 +29,7 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
     Private m_PersistString As GetPersistStringCallback
     Private m_LazyLoad As Boolean
     Private m_PlugInInst As IPlugIn
+    Private m_Icon As Object
 
     'Finds Icon -> Performance relevante Info
     Private Shared m_GetIconTime As Double
@@ -132,10 +133,11 @@ Imports WeifenLuo.WinFormsUI.Docking 'DockPanelSuite.2.11.03\lib\net45
     ''' </summary>
     ReadOnly Property Icon() As Object
         Get
-            ' Nothing is cached. Every read opens the resources again and, for a bitmap, creates a
-            ' new icon handle.
+            ' The icon found is kept, so a bitmap gets one icon handle, not a new one on every read.
+            ' Without an icon every read opens the resources again.
             Dim t0 As Double = DateAndTime.Timer
-            Icon = GetResourceIcon()
+            If m_Icon Is Nothing Then m_Icon = GetResourceIcon()
+            Icon = m_Icon
             ' The total is Shared, so it sums over all containers. The debug line shows that
             ' running total, not the time of this call.
             m_GetIconTime += (DateAndTime.Timer - t0)

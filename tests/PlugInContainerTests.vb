@@ -75,7 +75,7 @@ Public Class PlugInContainerTests
         Assert.Equal("Anzeige", container.TabName)
         container.TabName = "Reiter"
         Assert.Equal("Reiter", container.TabName)
-        Assert.IsType(Of Icon)(container.Icon)
+        Assert.Same(Assert.IsType(Of Icon)(container.Icon), container.Icon)
         Assert.Equal(GetType(DisplayPlugIn).FullName, container.PersistString.Invoke())
     End Sub
 
