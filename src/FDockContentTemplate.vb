@@ -78,15 +78,16 @@ Public Class FDockContentTemplate
     ''' </summary>
     ''' <param name="sp">SplitContainer, der korrigiert wird.</param>
     Public Sub FixSplitContainer(sp As SplitContainer)
-        Dim G As Graphics = Me.CreateGraphics
         Dim my As Single
-        ' Only DpiX is compared, so at 96 DPI nothing changes.
-        If G.DpiX = 96 Then Exit Sub
-        If sp.Orientation = Orientation.Vertical Then
-            my = G.DpiX / 96
-        Else
-            my = G.DpiY / 96
-        End If
+        Using G As Graphics = Me.CreateGraphics
+            ' Only DpiX is compared, so at 96 DPI nothing changes.
+            If G.DpiX = 96 Then Exit Sub
+            If sp.Orientation = Orientation.Vertical Then
+                my = G.DpiX / 96
+            Else
+                my = G.DpiY / 96
+            End If
+        End Using
         If sp.FixedPanel = FixedPanel.Panel1 Then
             ' Example at 144 DPI: factor 144 / 96 = 1.5, so a distance of 100 becomes 150. With
             ' FixedPanel.None nothing changes.

@@ -669,14 +669,14 @@ Public Class PlugInManager
     End Sub
 
     ''' <summary>
-    ''' The global address is compared ignoring case and delivered to every loaded module once,
-    ''' even if it is registered under several keys. Any other receiver must be a key of
+    ''' The global address is compared ignoring case and delivered once to every loaded module that
+    ''' has an instance, even if it is registered under several keys. Any other receiver must be a key of
     ''' m_LoadedPlugIns; unknown receivers are silently ignored.
     ''' </summary>
     Public Sub PublishInformation(ByVal Receiver As String, ByVal Sender As String, ByVal Key As String, ByVal Data As Object)
         If Receiver.ToLower = "Plugin_Global_Publish_Address".ToLower Then 'the address, which is layed over every plugin
             For Each Plugin As PlugInContainer In LoadedPluginsUnique
-                Plugin.PlugIn.PublishInformation(Receiver, Sender, Key, Data)
+                If Plugin.PlugIn IsNot Nothing Then Plugin.PlugIn.PublishInformation(Receiver, Sender, Key, Data)
             Next
         Else
             If m_LoadedPlugIns.ContainsKey(Receiver) Then
@@ -699,16 +699,16 @@ Public Class PlugInManager
     End Function
 
     ''' <summary>
-    ''' One Try surrounds the whole loop, so the first module that throws stops delivery to the
-    ''' remaining ones, and the error is swallowed.
+    ''' Each module is called in its own Try, so a module that throws or has no instance does not
+    ''' keep the others from being notified; the error is swallowed.
     ''' </summary>
     Public Sub CollectedDataChanged(ByVal sender As Object)
-        Try
-            For Each Plugin As PlugInContainer In LoadedPluginsUnique
-                Plugin.PlugIn.CollectedDataChanged(sender)
-            Next
-        Catch ex As Exception
-        End Try
+        For Each Plugin As PlugInContainer In LoadedPluginsUnique
+            Try
+                If Plugin.PlugIn IsNot Nothing Then Plugin.PlugIn.CollectedDataChanged(sender)
+            Catch ex As Exception
+            End Try
+        Next
     End Sub
 
     ''' <summary>
@@ -1038,7 +1038,8 @@ Public Class PlugInManager
     End Function
 
     ''' <summary>
-    ''' Creates the module instance if it has none yet. Any exception while filling the container is
+    ''' Creates the module instance if it has none yet. A window opened again under the same
+    ''' PlugInName replaces the registered one. Any exception while filling the container is
     ''' swallowed.
     ''' </summary>
     Public Sub LoadInFormContainer(PlugInCont As PlugInContainer)
@@ -1057,7 +1058,7 @@ Public Class PlugInManager
             Container.PlugIn = PlugInCont
             Container.panPlugInContainer.Controls.Add(Plugin)
             Container.Visible = True
-            m_LoadedPlugInContainers.Add(PlugInCont.PlugInName, Container)
+            m_LoadedPlugInContainers(PlugInCont.PlugInName) = Container
             AddHandler Container.FormClosed, AddressOf PlugInContainerFormClosed
             AddHandler Container.FormClosing, AddressOf PlugInContainerFormClosing
         Catch ex As Exception
@@ -1087,7 +1088,7 @@ Public Class PlugInManager
                     Plugin = Nothing
                     PlugInCont.ClearPlugIn()
                     m_LoadedPlugIns.Remove(PlugInCont.PlugInName)
-                    m_LoadedPlugInContainers.Remove(PlugInCont.FullTypeName)
+                    m_LoadedPlugInContainers.Remove(PlugInCont.PlugInName)
                 End If
             ElseIf PlugInCont.PlugIn IsNot Nothing Then
                 Plugin = PlugInCont.PlugIn
