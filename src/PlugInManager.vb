@@ -670,8 +670,8 @@ Public Class PlugInManager
 
     ''' <summary>
     ''' The global address is compared ignoring case and delivered once to every loaded module that
-    ''' has an instance, even if it is registered under several keys. Any other receiver must be a key of
-    ''' m_LoadedPlugIns; unknown receivers are silently ignored.
+    ''' has an instance, even if it is registered under several keys. Any other receiver must be a
+    ''' key of m_LoadedPlugIns; unknown receivers are silently ignored.
     ''' </summary>
     Public Sub PublishInformation(ByVal Receiver As String, ByVal Sender As String, ByVal Key As String, ByVal Data As Object)
         If Receiver.ToLower = "Plugin_Global_Publish_Address".ToLower Then 'the address, which is layed over every plugin
