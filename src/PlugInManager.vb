@@ -187,11 +187,11 @@ Public Class PlugInManager
     Private m_PlugInPath As String
 
     Private m_Owner As Form
-    Private m_DockPane As DockPanel
+    Private m_DockPanel As DockPanel
     Private m_InfoPanel As IInfoPanel
 
     Private m_ExtensionPoints As New Dictionary(Of String, Object)
-    Private m_ElementDataProvides As New Dictionary(Of String, TORTERIO.XMLStructure.IElementsDataProvider)
+    Private m_ElementsDataProviders As New Dictionary(Of String, TORTERIO.XMLStructure.IElementsDataProvider)
     Private m_SearchProviders As New Dictionary(Of Guid, TORTERIO.Search.ISearchProvider)
     Private m_ThemeReports As New ObjectModel.ObservableCollection(Of IThemeReport)
 
@@ -267,7 +267,7 @@ Public Class PlugInManager
 
     Public ReadOnly Property ElementsDataProviders() As Dictionary(Of String, TORTERIO.XMLStructure.IElementsDataProvider)
         Get
-            Return m_ElementDataProvides
+            Return m_ElementsDataProviders
         End Get
     End Property
 
@@ -289,7 +289,7 @@ Public Class PlugInManager
 
     Public ReadOnly Property DockPanel() As DockPanel
         Get
-            Return m_DockPane
+            Return m_DockPanel
         End Get
     End Property
 
@@ -724,28 +724,28 @@ Public Class PlugInManager
 
             Dim DLLFiles() As String = Directory.GetFiles(m_PlugInPath, "*.dll", SearchOption.AllDirectories)
             Dim assemblies As New ArrayList
-            Dim loadedAssemblis As Assembly() = AppDomain.CurrentDomain.GetAssemblies()
-            Dim loadedAnmes As New Specialized.StringCollection
+            Dim loadedAssemblies As Assembly() = AppDomain.CurrentDomain.GetAssemblies()
+            Dim loadedNames As New Specialized.StringCollection
 
 
             'get list of loaded assemblies
-            For Each a As Assembly In loadedAssemblis
+            For Each a As Assembly In loadedAssemblies
                 ' Dynamic assemblies have no file location, and reading Location on them throws,
                 ' so they are skipped.
                 If Not a.IsDynamic Then
                     Dim plgName As String = IO.Path.GetFileNameWithoutExtension(a.Location)
-                    loadedAnmes.Add(plgName.ToLower)
+                    loadedNames.Add(plgName.ToLower)
                 End If
             Next
 
             'some forbidden names, that are not loaded here for various reasons
-            loadedAnmes.Add("microsoft.cal")
-            loadedAnmes.Add("epplus")
-            loadedAnmes.Add("cefsharp")
-            loadedAnmes.Add("cefsharp.winforms")
-            loadedAnmes.Add("cefsharp.core")
-            loadedAnmes.Add("cefsharp.core.runtime")
-            loadedAnmes.Add("cefsharpbrowsercontrols")
+            loadedNames.Add("microsoft.cal")
+            loadedNames.Add("epplus")
+            loadedNames.Add("cefsharp")
+            loadedNames.Add("cefsharp.winforms")
+            loadedNames.Add("cefsharp.core")
+            loadedNames.Add("cefsharp.core.runtime")
+            loadedNames.Add("cefsharpbrowsercontrols")
 
             ' The native directory is appended to the private probing path before any library is
             ' loaded, so modules depending on it can resolve it during LoadFrom.
@@ -758,7 +758,7 @@ Public Class PlugInManager
                 ' Files are matched by file name without extension, ignoring case, against
                 ' assemblies already in the AppDomain and the excluded names above. Loading a
                 ' second copy of an already loaded assembly through LoadFrom is avoided this way.
-                If Not loadedAnmes.Contains(IO.Path.GetFileNameWithoutExtension(PlugInFile).ToLower) Then
+                If Not loadedNames.Contains(IO.Path.GetFileNameWithoutExtension(PlugInFile).ToLower) Then
                     Try
                         Dim assembly As Assembly = Reflection.Assembly.LoadFrom(PlugInFile)
                         ' A library that fails to load is reported and skipped; the remaining
@@ -894,7 +894,7 @@ Public Class PlugInManager
     ''' logs the assembly and skips its remaining attributes.
     ''' </summary>
     Private Sub LoadServicePlugins(ByVal assemblies As ArrayList)
-        Dim hiddenCreatePlguins As New SortedDictionary(Of String, PlugInInfoAttribute)
+        Dim hiddenCreatePlugins As New SortedDictionary(Of String, PlugInInfoAttribute)
         For Each Assembly As Assembly In assemblies
             Try
                 'Check if there are servicePlugins available
@@ -912,7 +912,7 @@ Public Class PlugInManager
                                 Dim SecurityAttribs As List(Of SecurityInfoAttribute) = GetCustomAttributes(Of SecurityInfoAttribute)(Assembly)
                                 If SecurityAttribs Is Nothing OrElse SecurityAttribs.Count = 0 Then
                                     'load the plugin immediatly - no security provider delays necessary
-                                    hiddenCreatePlguins.Add(att.ServicePlugInOrderUnique, att)
+                                    hiddenCreatePlugins.Add(att.ServicePlugInOrderUnique, att)
                                 Else
                                     'the plugin can only be loaded if it has at least read or write access to one of it's provided names
                                     Dim loadThisPlugin As Boolean = False
@@ -921,13 +921,13 @@ Public Class PlugInManager
                                             ' Needs SecurityProvider to be set. If it is Nothing,
                                             ' this call throws and the whole assembly is logged
                                             ' and skipped.
-                                            Dim secPolcy As Secure.Interface.ISecurityPolicy = SecurityProvider.GetInheritedSecPolicy(ProvidedName)
+                                            Dim secPolicy As Secure.Interface.ISecurityPolicy = SecurityProvider.GetInheritedSecPolicy(ProvidedName)
                                             ' Read or write access to any single provided name is
                                             ' enough. The first match exits the inner loop, and
                                             ' the check at the end of the outer loop stops the
                                             ' rest, so the plug-in is added once.
-                                            If secPolcy.AllowRead Or secPolcy.AllowWrite Then
-                                                hiddenCreatePlguins.Add(att.ServicePlugInOrderUnique, att)
+                                            If secPolicy.AllowRead Or secPolicy.AllowWrite Then
+                                                hiddenCreatePlugins.Add(att.ServicePlugInOrderUnique, att)
                                                 loadThisPlugin = True
                                                 Exit For
                                             End If
@@ -944,8 +944,8 @@ Public Class PlugInManager
             End Try
         Next
         'create hidden not craeted service plugins
-        For Each key As String In hiddenCreatePlguins.Keys
-            Dim att As PlugInInfoAttribute = hiddenCreatePlguins(key)
+        For Each key As String In hiddenCreatePlugins.Keys
+            Dim att As PlugInInfoAttribute = hiddenCreatePlugins(key)
             LoadPluginByInfoAttribute(att)
         Next
     End Sub
@@ -970,8 +970,8 @@ Public Class PlugInManager
                                 Dim loadThisPlugin As Boolean = False
                                 For Each secAttr As SecurityInfoAttribute In SecurityAttribs
                                     For Each ProvidedName In secAttr.ProvidedNames
-                                        Dim secPolcy As Secure.Interface.ISecurityPolicy = SecurityProvider.GetInheritedSecPolicy(ProvidedName)
-                                        If secPolcy.AllowRead Or secPolcy.AllowWrite Then
+                                        Dim secPolicy As Secure.Interface.ISecurityPolicy = SecurityProvider.GetInheritedSecPolicy(ProvidedName)
+                                        If secPolicy.AllowRead Or secPolicy.AllowWrite Then
                                             LoadPluginByInfoAttribute(att)
                                             loadThisPlugin = True
                                             Exit For
@@ -1018,19 +1018,19 @@ Public Class PlugInManager
     ''' check for Nothing.
     ''' </summary>
     Private Function GetCustomAttributes(Of T)(Assembly As Assembly) As List(Of T)
-        Dim secProvList As New List(Of T)
+        Dim attributes As New List(Of T)
         Try
             For Each type As Type In Assembly.GetTypes()
                 'we load not only service plugins but also modules
-                Dim secProvTypes As Object() = type.GetCustomAttributes(GetType(T), False)
-                For Each provType As Object In secProvTypes
-                    If TypeOf provType Is T Then
-                        If TypeOf provType Is ITypeHostAttribute Then DirectCast(provType, ITypeHostAttribute).HostingType = type
-                        secProvList.Add(CType(provType, T))
+                Dim typeAttributes As Object() = type.GetCustomAttributes(GetType(T), False)
+                For Each typeAttribute As Object In typeAttributes
+                    If TypeOf typeAttribute Is T Then
+                        If TypeOf typeAttribute Is ITypeHostAttribute Then DirectCast(typeAttribute, ITypeHostAttribute).HostingType = type
+                        attributes.Add(CType(typeAttribute, T))
                     End If
                 Next
             Next
-            Return secProvList
+            Return attributes
         Catch Ex As Exception
             LogHandler.LogError(GetType(PlugInManager), String.Format("Fehler beim laden der Assembly (Services Resolving): {0}.", Assembly.FullName), Ex)
         End Try
@@ -1072,7 +1072,7 @@ Public Class PlugInManager
     ''' </summary>
     <CLSCompliant(True)>
     Public Function LoadInDockContent(PlugInCont As PlugInContainer, Optional ByVal Show As Boolean = True, Optional ByVal Reset As Boolean = True) As FDockContentTemplate
-        If Me.m_DockPane IsNot Nothing Then
+        If Me.m_DockPanel IsNot Nothing Then
             If Reset Then PlugInCont.ClearPlugIn()
             Dim Plugin As AbstractPlugInUC = Nothing
             ' A lazy module gets an empty placeholder control flagged LazyLoad instead of a real
@@ -1096,7 +1096,7 @@ Public Class PlugInManager
             If Plugin IsNot Nothing Then
                 Try
                     Dim Container As New FDockContentTemplate
-                    Container.DockPanel = m_DockPane
+                    Container.DockPanel = m_DockPanel
                     Container.Controls.Add(Plugin)
                     InitializePlugInLayoutParams(Plugin, Container)
                     Container.Text = PlugInCont.PlugInName
@@ -1107,7 +1107,7 @@ Public Class PlugInManager
                     ' The persist string callback lets the dock layout restore this window later
                     ' through GetDockContent.
                     Container.DockHandler.GetPersistStringCallback = PlugInCont.PersistString
-                    If Show Then Container.Show(m_DockPane)
+                    If Show Then Container.Show(m_DockPanel)
                     ' A container opened again under the same PlugInName replaces the registered
                     ' one.
                     If m_LoadedPlugInContainers.ContainsKey(PlugInCont.PlugInName) Then
@@ -1189,7 +1189,7 @@ Public Class PlugInManager
         RegisterMySettings()
         m_PlugInPath = PlugInPath
         m_Owner = Owner
-        m_DockPane = DockPanel
+        m_DockPanel = DockPanel
     End Sub
 
 #Region "Settings Area"
