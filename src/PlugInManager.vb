@@ -32,7 +32,7 @@ Public Class PlugInManager
             SwitchPluginAbfallmanagement()
             ' Composite values are joined with ";", so the parts must not contain ";" themselves.
             ' For example, "R1" and 2024 give "R1;2024".
-            SetSessionValue("Abfall_ShowSummenEingabe", RKVId.ToString & ";" & Year.ToString)
+            SetSessionValue(Infrastructure.SessionValues.Abfall_ShowSummenEingabe, RKVId.ToString & ";" & Year.ToString)
         End Sub
 
         ''' <summary>
@@ -41,12 +41,12 @@ Public Class PlugInManager
         ''' </summary>
         Public Shared Sub SwitchPluginAlarmierungsmanagement(Optional id As Integer = Nothing)
             SwitchPlugin(PluginAlarmierungsmanagement)
-            If id <> Nothing Then SetSessionValue("Alarm_ShowAlarm", id)
+            If id <> Nothing Then SetSessionValue(Infrastructure.SessionValues.Alarm_ShowAlarm, id)
         End Sub
 
         Public Shared Sub SwitchPluginAuftragsverwaltung(Optional id As Integer = Nothing)
             SwitchPlugin(PluginAuftragsverwaltung)
-            If id <> Nothing Then SetSessionValue("Auftrag_SetAuftragEdit", id)
+            If id <> Nothing Then SetSessionValue(Infrastructure.SessionValues.Auftrag_SetAuftragEdit, id)
         End Sub
 
         Public Shared Sub SwitchPluginBrandschutz()
@@ -55,12 +55,12 @@ Public Class PlugInManager
 
         Public Shared Sub SwitchPluginBrandschutz(ByVal rkvID As String, ByVal id As Integer, ByVal year As Integer)
             SwitchPluginBrandschutz()
-            SetSessionValue("Brand_ShowEigenkontrolle", rkvID.ToString & ";" & id.ToString & ";" & year.ToString)
+            SetSessionValue(Infrastructure.SessionValues.Brand_ShowEigenkontrolle, rkvID.ToString & ";" & id.ToString & ";" & year.ToString)
         End Sub
 
         Public Shared Sub SwitchPluginDokumentenmanagement(Optional id As Integer = Nothing)
             SwitchPlugin(PluginDokumentenmanagement)
-            If id <> Nothing Then SetSessionValue("Doc_SetDocEdit", id)
+            If id <> Nothing Then SetSessionValue(Infrastructure.SessionValues.Doc_SetDocEdit, id)
         End Sub
 
         Public Shared Sub SwitchPluginEnergiemangementExterneEingabe()
@@ -69,7 +69,7 @@ Public Class PlugInManager
 
         Public Shared Sub SwitchPluginEnergiemangementExterneEingabe(ebbID As Integer, year As Integer)
             SwitchPluginEnergiemangementExterneEingabe()
-            SetSessionValue("EnergieEx_ShowZaehler", ebbID.ToString & ";" & year.ToString)
+            SetSessionValue(Infrastructure.SessionValues.EnergieEx_ShowZaehler, ebbID.ToString & ";" & year.ToString)
         End Sub
 
         Public Shared Sub SwitchPluginImmobilienberichte()
@@ -78,7 +78,7 @@ Public Class PlugInManager
 
         Public Shared Sub SwitchPluginImmobilienberichte(liegID As String, year As Integer, quartal As Integer)
             SwitchPluginImmobilienberichte()
-            SetSessionValue("LIGInv_ShowQuartal", liegID.ToString & ";" & year.ToString & ";" & quartal.ToString)
+            SetSessionValue(Infrastructure.SessionValues.LIGInv_ShowQuartal, liegID.ToString & ";" & year.ToString & ";" & quartal.ToString)
         End Sub
 
         Public Shared Sub SwitchPluginProjektmanagement()
@@ -87,7 +87,7 @@ Public Class PlugInManager
 
         Public Shared Sub SwitchPluginUmweltmanagement(Optional id As Integer = Nothing)
             SwitchPlugin(PluginUmweltmanagement)
-            If id <> Nothing Then SetSessionValue("Umw_ShowRechtsregister", id)
+            If id <> Nothing Then SetSessionValue(Infrastructure.SessionValues.Umw_ShowRechtsregister, id)
         End Sub
 
         Public Shared Sub SwitchPluginDOX()
@@ -100,12 +100,12 @@ Public Class PlugInManager
         Public Shared Sub SwitchPluginDOX(AppSpaceUid As String, pidxHid As String)
             SwitchPluginDOX()
             ' The third, empty element leaves a trailing separator: "uid;hid;".
-            SetSessionValue("DOX_SelectInTree", {AppSpaceUid.ToString, pidxHid.ToString, ""})
+            SetSessionValue(Infrastructure.SessionValues.DOX_SelectInTree, {AppSpaceUid.ToString, pidxHid.ToString, ""})
         End Sub
 
         Public Shared Sub SwitchPluginProzessDokumente(Optional id As Integer = Nothing)
             SwitchPlugin(PluginProzessDokumente)
-            If id <> Nothing Then SetSessionValue("ProzessDokumente_ShowVertrag", id)
+            If id <> Nothing Then SetSessionValue(Infrastructure.SessionValues.ProzessDokumente_ShowVertrag, id)
         End Sub
 
         Public Shared Sub SwitchPluginBaudokumentation()
@@ -114,17 +114,17 @@ Public Class PlugInManager
 
         Public Shared Sub SwitchPluginBaudokumentationMangel(mangelUid As String)
             SwitchPluginBaudokumentation()
-            SetSessionValue("FOTODOK_GoToMangel", mangelUid)
+            SetSessionValue(Infrastructure.SessionValues.FOTODOK_GoToMangel, mangelUid)
         End Sub
 
         Public Shared Sub SwitchPersonaldatenverwaltung(Optional Person As String = Nothing)
             SwitchPlugin(PluginPersonalDatenVerwaltung)
-            If Person IsNot Nothing Then SetSessionValue("PersMain_SelectSpecificMember", Person)
+            If Person IsNot Nothing Then SetSessionValue(Infrastructure.SessionValues.PersMain_SelectSpecificMember, Person)
         End Sub
 
         Public Shared Sub SwitchObjektverwaltung(Optional liegid As String = Nothing)
             SwitchPlugin(PluginObjektmanageent)
-            If liegid IsNot Nothing Then SetSessionValue("Objektmanagement_SelectSpecificLiegID", liegid)
+            If liegid IsNot Nothing Then SetSessionValue(Infrastructure.SessionValues.Objektmanagement_SelectSpecificLiegID, liegid)
         End Sub
 
         Public Shared Sub JumpToSpecificPersonInPersonaldatenverwaltungFromOutside(PNR As String, DVERNR As String, Optional AusgetretenStatus As String = "")
@@ -138,7 +138,7 @@ Public Class PlugInManager
         End Sub
 
         Public Shared Sub SwitchPlugin(pluginName As String)
-            SetSessionValue("RKVView_Plugin_Foreground", pluginName)
+            SetSessionValue(Infrastructure.SessionValues.RKVView_Plugin_Foreground, pluginName)
         End Sub
 
         Private Shared Sub SetSessionValue(sessionKey As String, values As String())
@@ -674,7 +674,7 @@ Public Class PlugInManager
     ''' key of m_LoadedPlugIns; unknown receivers are silently ignored.
     ''' </summary>
     Public Sub PublishInformation(ByVal Receiver As String, ByVal Sender As String, ByVal Key As String, ByVal Data As Object)
-        If Receiver.ToLower = "Plugin_Global_Publish_Address".ToLower Then 'the address, which is layed over every plugin
+        If Receiver.ToLower = Infrastructure.GlobalPluginPublishAddress.ToLower Then 'the address, which is layed over every plugin
             For Each Plugin As PlugInContainer In LoadedPluginsUnique
                 If Plugin.PlugIn IsNot Nothing Then Plugin.PlugIn.PublishInformation(Receiver, Sender, Key, Data)
             Next
