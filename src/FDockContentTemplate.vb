@@ -78,31 +78,31 @@ Public Class FDockContentTemplate
     ''' </summary>
     ''' <param name="sp">SplitContainer, der korrigiert wird.</param>
     Public Sub FixSplitContainer(sp As SplitContainer)
-        Dim my As Single
+        Dim factor As Single
         Using G As Graphics = Me.CreateGraphics
             ' Only DpiX is compared, so at 96 DPI nothing changes.
             If G.DpiX = 96 Then Exit Sub
             If sp.Orientation = Orientation.Vertical Then
-                my = G.DpiX / 96
+                factor = G.DpiX / 96
             Else
-                my = G.DpiY / 96
+                factor = G.DpiY / 96
             End If
         End Using
         If sp.FixedPanel = FixedPanel.Panel1 Then
             ' Example at 144 DPI: factor 144 / 96 = 1.5, so a distance of 100 becomes 150. With
             ' FixedPanel.None nothing changes.
-            sp.SplitterDistance = CInt(sp.SplitterDistance * my)
+            sp.SplitterDistance = CInt(sp.SplitterDistance * factor)
         ElseIf sp.FixedPanel = FixedPanel.Panel2 Then
-            Dim ddist As Integer, ddist2 As Integer
+            Dim panelSize As Integer, scaledPanelSize As Integer
             If sp.Orientation = Orientation.Vertical Then
-                ddist = sp.Panel2.ClientSize.Width
+                panelSize = sp.Panel2.ClientSize.Width
             Else
-                ddist = sp.Panel2.ClientSize.Height
+                panelSize = sp.Panel2.ClientSize.Height
             End If
-            ddist2 = CInt(ddist * my)
+            scaledPanelSize = CInt(panelSize * factor)
             ' Panel2 keeps its scaled size: a width of 100 grows to 150 at factor 1.5, so the
             ' splitter moves 50 toward Panel1.
-            sp.SplitterDistance -= (ddist2 - ddist)
+            sp.SplitterDistance -= (scaledPanelSize - panelSize)
         End If
     End Sub
 
