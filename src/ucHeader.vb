@@ -147,23 +147,23 @@ Public Class ucHeader
         panLeft.Top = 69
     End Sub
     Private Sub LoadImages()
-        Dim ed As String = System.IO.Path.Combine(PlugInManager.AppDataPath, "HeaderImages")
-        If System.IO.Directory.Exists(ed) Then
+        Dim imageFolder As String = System.IO.Path.Combine(PlugInManager.AppDataPath, "HeaderImages")
+        If System.IO.Directory.Exists(imageFolder) Then
             ' Name matching is lowercased and needs exactly three extension characters:
             ' "LogoLeft.PNG" matches, "logoleft.jpeg" does not. If several files match, the last
             ' one enumerated wins.
-            Dim treffer = System.IO.Directory.GetFiles(ed, "logo*.*")
+            Dim treffer = System.IO.Directory.GetFiles(imageFolder, "logo*.*")
             For Each f As String In treffer
-                Dim f2 = IO.Path.GetFileName(f)
-                If f2.ToLower() Like "logoleft.???" Then
+                Dim fileName = IO.Path.GetFileName(f)
+                If fileName.ToLower() Like "logoleft.???" Then
                     LoadImageInBox(picLeft, f)
-                ElseIf f2.ToLower() Like "logoright.???" Then
+                ElseIf fileName.ToLower() Like "logoright.???" Then
                     LoadImageInBox(picRight, f)
-                    Dim i = picRight.BackgroundImage
+                    Dim logo = picRight.BackgroundImage
                     ' Right-aligns the logo shown, the designer's if the file could not be loaded,
                     ' inside its 300-pixel panel: a 200-pixel image is placed at x 100.
-                    picRight.Location = New Point(panLogoRight.Width - i.Width, 0)
-                    picRight.Width = i.Width
+                    picRight.Location = New Point(panLogoRight.Width - logo.Width, 0)
+                    picRight.Width = logo.Width
                 End If
             Next
         End If
@@ -171,9 +171,8 @@ Public Class ucHeader
 
     Private Sub LoadImageInBox(ByVal ImgCtrl As PictureBox, ByVal Img As String)
         Try
-            Dim bild As Image = Image.FromFile(Img)
             ' The logo is set as BackgroundImage, which the designer centres, not as Image.
-            ImgCtrl.BackgroundImage = bild
+            ImgCtrl.BackgroundImage = Image.FromFile(Img)
         Catch ex As Exception
             MsgBox("Bild konnte nicht geladen werden!" & vbNewLine & Img & vbNewLine & ex.Message, MsgBoxStyle.Critical, "")
         End Try
@@ -216,20 +215,20 @@ Public Class ucHeader
     Public Event ZoomLevelChanged(zoomLevel As String)
 
     Private Sub cmbZoom_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbZoom.SelectedIndexChanged
-        Dim z As String = cmbZoom.SelectedItem
+        Dim zoom As String = cmbZoom.SelectedItem
         ' Sizes are 8.25 pt times the zoom factor, rounded: 8.25 × 1.25 = 10.3125, shown as 10.31.
-        Dim fs As Double = 8.25
-        Select Case z
+        Dim size As Double = 8.25
+        Select Case zoom
             Case "100%"
-                fs = 8.25
+                size = 8.25
             Case "125%"
-                fs = 10.31
+                size = 10.31
             Case "150%"
-                fs = 12.38
+                size = 12.38
             Case "200%"
-                fs = 16.5
+                size = 16.5
         End Select
-        Dim neueSchrift As New Font(Me.Font.FontFamily, fs)
+        Dim neueSchrift As New Font(Me.Font.FontFamily, size)
 
         ' Without a control named "dgAnlagenList" somewhere below the grandparent no font changes.
         ' The font is set on that list's parent and grandparent, so it reaches the list through
@@ -241,6 +240,6 @@ Public Class ucHeader
             Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault().Parent.Font = neueSchrift
         End If
 
-        RaiseEvent ZoomLevelChanged(z)
+        RaiseEvent ZoomLevelChanged(zoom)
     End Sub
 End Class

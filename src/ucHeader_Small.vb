@@ -123,14 +123,12 @@ Public Class ucHeader_Small
         cmbZoom.SelectedIndex = 0
     End Sub
 
-    Private Sub ucHeader_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ucHeader_Small_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
     End Sub
 
     Private Sub LoadImageInBox(ByVal ImgCtrl As System.Windows.Forms.PictureBox, ByVal Img As String)
         Try
-            Dim oImage As Image
-            oImage = System.Drawing.Image.FromFile(Img)
-            ImgCtrl.BackgroundImage = oImage
+            ImgCtrl.BackgroundImage = System.Drawing.Image.FromFile(Img)
         Catch ex As Exception
             MsgBox("Bild konnte nicht geladen werden!" & vbNewLine & Img & vbNewLine & ex.Message, MsgBoxStyle.Critical, "")
         End Try
@@ -145,21 +143,21 @@ Public Class ucHeader_Small
             Dim gr As Drawing.Graphics = Me.CreateGraphics
             Dim sz As SizeF = gr.MeasureString(lblTitle.Text, lblTitle.Font)
             gr.Dispose()
-            Dim p As Double = 0
+            Dim aktprozent As Double = 0
 
             ' Empty text or a zero width resets the title to full size instead of the 6 floor.
             If lblTitle.Text <> String.Empty AndAlso lblTitle.Width > 0 Then
-                ' p is the label width over the measured text width. A 448-wide label with text
-                ' measuring 560 gives p = 0.8, so 14.25 becomes 11.4.
-                p = lblTitle.Width / sz.Width
+                ' aktprozent is the label width over the measured text width. A 448-wide label
+                ' with text measuring 560 gives aktprozent = 0.8, so 14.25 becomes 11.4.
+                aktprozent = lblTitle.Width / sz.Width
 
                 ' The result is kept between 6 and 14.25, the designer's title size.
-                If lblTitle.Font.Size * p > 14.25 Then
+                If lblTitle.Font.Size * aktprozent > 14.25 Then
                     lblTitle.Font = New Drawing.Font("Arial", 14.25)
-                ElseIf lblTitle.Font.Size * p < 6 Then
+                ElseIf lblTitle.Font.Size * aktprozent < 6 Then
                     lblTitle.Font = New Drawing.Font("Arial", 6) ' so that the font does not disappear entirely
                 Else
-                    lblTitle.Font = New Drawing.Font("Arial", lblTitle.Font.Size * p)
+                    lblTitle.Font = New Drawing.Font("Arial", lblTitle.Font.Size * aktprozent)
                 End If
             Else
                 lblTitle.Font = New Drawing.Font("Arial", 14.25)
@@ -191,7 +189,7 @@ Public Class ucHeader_Small
                 size = 16.5
         End Select
 
-        Dim f As New Font(Me.Font.FontFamily, size)
+        Dim neueSchrift As New Font(Me.Font.FontFamily, size)
 
         If Not Me.Parent Is Nothing AndAlso Not Me.Parent.Parent Is Nothing AndAlso
            Me.Parent.Parent.Controls.Find("dgAnlagenList", True).Any() Then
@@ -199,8 +197,8 @@ Public Class ucHeader_Small
             ' located, and the font is set on that control's parent and grandparent. The zoom
             ' therefore reaches the list through the containers that hold it. Nothing is resized
             ' while the header has no grandparent or no such list.
-            Me.Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault.Parent.Parent.Font = f
-            Me.Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault.Parent.Font = f
+            Me.Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault.Parent.Parent.Font = neueSchrift
+            Me.Parent.Parent.Controls.Find("dgAnlagenList", True).FirstOrDefault.Parent.Font = neueSchrift
         End If
 
         RaiseEvent ZoomLevelChanged(zoom)
